@@ -4,7 +4,7 @@ Imports System.ComponentModel
 Imports System.IO
 Imports CyviVik.Act.VisualBasic.Utilities.CsvIO
 Imports System.Text.RegularExpressions
-Imports Dcws = Act.Dcws
+Imports Dcws = CyviVik.Act.Dcws
 
 Public Class MainForm
 
