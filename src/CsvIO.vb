@@ -109,6 +109,7 @@ Namespace Act.VisualBasic.Utilities.CsvIO
 
         Private Shared ReadOnly DelimiterText As String = ChrW(Delimiter.Comma)
         Private Shared ReadOnly QuotationMarkText As String = ChrW(QuotationMark.Double)
+        Private Shared ReadOnly CharsToQuote As Char() = {ChrW(Delimiter.Comma), ChrW(QuotationMark.Double), ControlChars.Cr, ControlChars.Lf}
 
         Private ReadOnly writer_ As TextWriter
 
@@ -125,7 +126,7 @@ Namespace Act.VisualBasic.Utilities.CsvIO
         End Sub
 
         Private Shared Function Quote(field As String) As String
-            If field.IndexOfAny({ChrW(Delimiter.Comma), ChrW(QuotationMark.Double), ControlChars.Cr, ControlChars.Lf}) < 0 Then
+            If field.IndexOfAny(CharsToQuote) < 0 Then
                 Return field
             End If
             Return QuotationMarkText & field.Replace(QuotationMarkText, QuotationMarkText & QuotationMarkText) & QuotationMarkText
