@@ -150,11 +150,13 @@ Public Class MainForm
         Catch wx As WebException
             results.AppendLine("通信エラーが発生しました。")
             results.AppendLine(wx.Message)
-        Catch
+        Catch ex As Exception
+            results.AppendLine("エラーが発生しました。")
+            results.AppendLine(ex.Message)
         End Try
 
-        ' Any exception other than WebException ends the run, and the text holds only the lines
-        ' appended before it.
+        ' Any exception other than WebException ends the run, and the text holds the lines appended
+        ' before it and the error's message.
         Return results.ToString
     End Function
 

@@ -88,7 +88,7 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
-    Public Sub CalcReportsRangeOverMaximumUnreachableServerAndFailedBatch()
+    Public Sub CalcReportsRangeOverMaximumUnreachableServerBadRowAndFailedBatch()
         Using form = ShowMainForm()
             Dim results = Find(Of TextBox)(form, "textBoxResults")
             Dim button = Find(Of Button)(form, "buttonCalc")
@@ -105,6 +105,11 @@ Public Class MainFormTests
             ' Nothing listens on this loopback address.
             Calc(form, rows, "http://127.0.0.2/DCAdmin/ACTDCADMIN.asmx")
             Assert.StartsWith("通信エラーが発生しました。" & Environment.NewLine, results.Text)
+            Assert.True(Pump(Function() button.Enabled, 3))
+
+            ' A row without a latitude column stops the run with the error's message.
+            Calc(form, {"S,,139,35", "X,,139"})
+            Assert.Contains(Environment.NewLine & "エラーが発生しました。" & Environment.NewLine, results.Text)
             Assert.True(Pump(Function() button.Enabled, 3))
 
             ' A coordinate that the server cannot parse fails its batch, and the output is still written.
